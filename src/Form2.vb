@@ -11,8 +11,9 @@ Public Class Form2
         If Directory.Exists("SaveGames") Then
             My.Computer.FileSystem.DeleteDirectory("SaveGames", FileIO.DeleteDirectoryOption.DeleteAllContents)
         End If
-        ' Application.Exit closes every form, so closing this window ends the whole program.
-        Application.Exit()
+        ' Application.Exit closes every form, so closing this window ends the whole program. It
+        ' raises this event again, with ApplicationExitCall, where it must not be called again.
+        If e.CloseReason <> CloseReason.ApplicationExitCall Then Application.Exit()
     End Sub
 
     Private Sub Form2_Load(sender As Object, e As EventArgs) Handles MyBase.Load
@@ -45,10 +46,12 @@ Public Class Form2
         Catch f As Exception
         End Try
 
-        ' An empty list makes SelectedIndex = 0 throw. If ComboBox1 is empty, ComboBox2 is also
-        ' left without a selection, because the exception skips that line.
+        ' An empty list makes SelectedIndex = 0 throw, so each list is selected in a Try of its own.
         Try
             ComboBox1.SelectedIndex = 0
+        Catch g As Exception
+        End Try
+        Try
             ComboBox2.SelectedIndex = 0
         Catch g As Exception
         End Try
@@ -96,12 +99,12 @@ Public Class Form2
             Dim fold8 As String = "C:/Users/" + Form1.TextBox1.Text + "/AppData/Roaming/Macromedia/Flash Player/#SharedObjects/" + Me.ComboBox1.Text + "/uploads.ungrounded.net"
             Dim fold As String = "C:/Users/" + Form1.TextBox1.Text + "/AppData/Local/Google/Chrome/User Data/Default/Pepper Data/Shockwave Flash/WritableRoot/#SharedObjects/" + Me.ComboBox2.Text + "/cache.armorgames.com"
             Dim fold4 As String = "C:/Users/" + Form1.TextBox1.Text + "/AppData/Roaming/Macromedia/Flash Player/#SharedObjects/" + Me.ComboBox1.Text + "/cache.armorgames.com"
-            Dim fold10 As String = "C:/Users/" + Form1.TextBox1.Text + "/AppData/Roaming/Macromedia/Flash Player/#SharedObjects/" + Me.ComboBox1.Text + "/" + domain5
+            Dim fold10 As String = "C:/Users/" + Form1.TextBox1.Text + "/AppData/Local/Google/Chrome/User Data/Default/Pepper Data/Shockwave Flash/WritableRoot/#SharedObjects/" + Me.ComboBox2.Text + "/" + domain5
             Dim fold16 As String = "C:/Users/" + Form1.TextBox1.Text + "/AppData/Roaming/Macromedia/Flash Player/#SharedObjects/" + Me.ComboBox1.Text + "/" + domain5
-            Dim fold17 As String = "C:/Users/" + Form1.TextBox1.Text + "/AppData/Roaming/Macromedia/Flash Player/#SharedObjects/" + Me.ComboBox1.Text + "/" + domain4
+            Dim fold17 As String = "C:/Users/" + Form1.TextBox1.Text + "/AppData/Local/Google/Chrome/User Data/Default/Pepper Data/Shockwave Flash/WritableRoot/#SharedObjects/" + Me.ComboBox2.Text + "/" + domain4
             Dim fold18 As String = "C:/Users/" + Form1.TextBox1.Text + "/AppData/Roaming/Macromedia/Flash Player/#SharedObjects/" + Me.ComboBox1.Text + "/" + domain4
 
-            Dim fold11 As String = "C:/Users/" + Form1.TextBox1.Text + "/AppData/Roaming/Macromedia/Flash Player/#SharedObjects/" + Me.ComboBox1.Text + "/" + domain6
+            Dim fold11 As String = "C:/Users/" + Form1.TextBox1.Text + "/AppData/Local/Google/Chrome/User Data/Default/Pepper Data/Shockwave Flash/WritableRoot/#SharedObjects/" + Me.ComboBox2.Text + "/" + domain6
             Dim fold12 As String = "C:/Users/" + Form1.TextBox1.Text + "/AppData/Roaming/Macromedia/Flash Player/#SharedObjects/" + Me.ComboBox1.Text + "/" + domain6
 
             Dim currentDirectory As String = My.Application.Info.DirectoryPath
@@ -129,6 +132,9 @@ Public Class Form2
             End If
             If Directory.Exists(fold) Then
                 My.Computer.FileSystem.CopyDirectory(fold, currentDirectory + "/SaveGames/armorgamesChrome", True)
+            End If
+            If Directory.Exists(fold4) Then
+                My.Computer.FileSystem.CopyDirectory(fold4, currentDirectory + "/SaveGames/armorgamesNonChrome", True)
             End If
             If Directory.Exists(fold16) Then
                 My.Computer.FileSystem.CopyDirectory(fold16, currentDirectory + "/SaveGames/KongExternalNonChrome", True)
