@@ -137,17 +137,17 @@ Public Class FormTests
                     ChromeRoot + "C1/cdn3.kongcdn.com/d.sol")
         Dim form2 = OpenForm2("erin")
 
+        Dim firstSave As String() = {"SaveGames/InteralKongChrome/c.sol", "SaveGames/InternalNonChrome/e.sol",
+                                     "SaveGames/KongExternalChrome/b.sol", "SaveGames/armorgamesNonChrome/a.sol",
+                                     "SaveGames/cdn3KongChrome/d.sol"}
+
         Assert.Equal("Done Zipping", ClickForMessage(form2.Button2))
-        Assert.Equal({"SaveGames/InteralKongChrome/c.sol", "SaveGames/InternalNonChrome/e.sol",
-                      "SaveGames/KongExternalChrome/b.sol", "SaveGames/armorgamesNonChrome/a.sol",
-                      "SaveGames/cdn3KongChrome/d.sol"}, ZippedFiles())
+        Assert.Equal(firstSave, ZippedFiles())
         Assert.False(Directory.Exists("SaveGames"))
 
         MakeProfile("erin", ChromeRoot + "C1/cdn3.kongcdn.com/f.sol")
         Assert.Equal("Done Zipping", ClickForMessage(form2.Button2))
-        Assert.Equal({"SaveGames/InteralKongChrome/c.sol", "SaveGames/InternalNonChrome/e.sol",
-                      "SaveGames/KongExternalChrome/b.sol", "SaveGames/armorgamesNonChrome/a.sol",
-                      "SaveGames/cdn3KongChrome/d.sol", "SaveGames/cdn3KongChrome/f.sol"}, ZippedFiles())
+        Assert.Equal(firstSave.Concat({"SaveGames/cdn3KongChrome/f.sol"}), ZippedFiles())
     End Sub
 
     <Fact>
