@@ -17,6 +17,9 @@ Public Class Form2
     End Sub
 
     Private Sub Form2_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+        ' Button2 stages and archives the saves in the program's folder, so that folder becomes
+        ' the working directory that the relative SaveGames, SaveGameZIPs and Saves.zip use.
+        Directory.SetCurrentDirectory(My.Application.Info.DirectoryPath)
         Label2.Text = Form1.TextBox1.Text
 
         ' Both roots depend on the username typed on Form1. Every path on this form is built from
