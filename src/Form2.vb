@@ -24,39 +24,39 @@ Public Class Form2
 
         ' Both roots depend on the username typed on Form1. Every path on this form is built from
         ' that same text.
-        Dim dir As [String] = "C:\Users\" + Form1.TextBox1.Text + "\AppData\Roaming\Macromedia\Flash Player\#SharedObjects"
-        Dim dir2 As [String] = "C:\Users\" + Form1.TextBox1.Text + "\AppData\Local\Google\Chrome\User Data\Default\Pepper Data\Shockwave Flash\WritableRoot\#SharedObjects"
+        Dim nonChromeRoot As String = "C:\Users\" + Form1.TextBox1.Text + "\AppData\Roaming\Macromedia\Flash Player\#SharedObjects"
+        Dim chromeRoot As String = "C:\Users\" + Form1.TextBox1.Text + "\AppData\Local\Google\Chrome\User Data\Default\Pepper Data\Shockwave Flash\WritableRoot\#SharedObjects"
 
         ' A missing #SharedObjects folder throws here and leaves that list empty, so the form
         ' still opens.
         Try
-            Dim dirs As [String]() = Directory.GetDirectories(dir)
+            Dim dirs As String() = Directory.GetDirectories(nonChromeRoot)
 
-            For Each singleDir As [String] In dirs
-                Dim fol As New DirectoryInfo(singleDir)
-                ComboBox1.Items.Add(fol.Name)
+            For Each singleDir As String In dirs
+                Dim profile As New DirectoryInfo(singleDir)
+                ComboBox1.Items.Add(profile.Name)
             Next singleDir
-        Catch ex1 As Exception
+        Catch ex As Exception
         End Try
 
         Try
-            Dim dirs As [String]() = Directory.GetDirectories(dir2)
+            Dim dirs As String() = Directory.GetDirectories(chromeRoot)
 
-            For Each singleDir As [String] In dirs
-                Dim fir As New DirectoryInfo(singleDir)
-                ComboBox2.Items.Add(fir.Name)
+            For Each singleDir As String In dirs
+                Dim profile As New DirectoryInfo(singleDir)
+                ComboBox2.Items.Add(profile.Name)
             Next singleDir
-        Catch f As Exception
+        Catch ex As Exception
         End Try
 
         ' An empty list makes SelectedIndex = 0 throw, so each list is selected in a Try of its own.
         Try
             ComboBox1.SelectedIndex = 0
-        Catch g As Exception
+        Catch ex As Exception
         End Try
         Try
             ComboBox2.SelectedIndex = 0
-        Catch g As Exception
+        Catch ex As Exception
         End Try
 
         ' These folders are given as relative paths, so they resolve against the working
