@@ -85,77 +85,77 @@ Public Class Form2
             ' Catch below reports.
             Dim seven As String = "7za.exe"
 
-            Dim domain3 As String = "chat.kongregate.com"
-            Dim domain2 As String = "assets.kongregate.com"
-            Dim domain5 As String = "external.kongregate-games.com"
-            Dim domain4 As String = "internal.kongregate.com"
-            Dim domain6 As String = "cdn3.kongcdn.com"
+            Dim chatDomain As String = "chat.kongregate.com"
+            Dim assetsDomain As String = "assets.kongregate.com"
+            Dim externalDomain As String = "external.kongregate-games.com"
+            Dim internalDomain As String = "internal.kongregate.com"
+            Dim cdn3Domain As String = "cdn3.kongcdn.com"
 
             ' Each source is one Flash profile folder, picked in the combo box, joined with a
             ' site's folder name. ComboBox2 selects the Chrome profile and ComboBox1 selects the
             ' other one.
-            Dim fold9 As String = "C:/Users/" + Form1.TextBox1.Text + "/AppData/Local/Google/Chrome/User Data/Default/Pepper Data/Shockwave Flash/WritableRoot/#SharedObjects/" + Me.ComboBox2.Text + "/" + domain2
-            Dim fold2 As String = "C:/Users/" + Form1.TextBox1.Text + "/AppData/Local/Google/Chrome/User Data/Default/Pepper Data/Shockwave Flash/WritableRoot/#SharedObjects/" + Me.ComboBox2.Text + "/" + domain3
-            Dim fold5 As String = "C:/Users/" + Form1.TextBox1.Text + "/AppData/Roaming/Macromedia/Flash Player/#SharedObjects/" + Me.ComboBox1.Text + "/" + domain2
-            Dim fold6 As String = "C:/Users/" + Form1.TextBox1.Text + "/AppData/Roaming/Macromedia/Flash Player/#SharedObjects/" + Me.ComboBox1.Text + "/" + domain3
-            Dim fold7 As String = "C:/Users/" + Form1.TextBox1.Text + "/AppData/Local/Google/Chrome/User Data/Default/Pepper Data/Shockwave Flash/WritableRoot/#SharedObjects/" + Me.ComboBox2.Text + "/uploads.ungrounded.net"
-            Dim fold8 As String = "C:/Users/" + Form1.TextBox1.Text + "/AppData/Roaming/Macromedia/Flash Player/#SharedObjects/" + Me.ComboBox1.Text + "/uploads.ungrounded.net"
-            Dim fold As String = "C:/Users/" + Form1.TextBox1.Text + "/AppData/Local/Google/Chrome/User Data/Default/Pepper Data/Shockwave Flash/WritableRoot/#SharedObjects/" + Me.ComboBox2.Text + "/cache.armorgames.com"
-            Dim fold4 As String = "C:/Users/" + Form1.TextBox1.Text + "/AppData/Roaming/Macromedia/Flash Player/#SharedObjects/" + Me.ComboBox1.Text + "/cache.armorgames.com"
-            Dim fold10 As String = "C:/Users/" + Form1.TextBox1.Text + "/AppData/Local/Google/Chrome/User Data/Default/Pepper Data/Shockwave Flash/WritableRoot/#SharedObjects/" + Me.ComboBox2.Text + "/" + domain5
-            Dim fold16 As String = "C:/Users/" + Form1.TextBox1.Text + "/AppData/Roaming/Macromedia/Flash Player/#SharedObjects/" + Me.ComboBox1.Text + "/" + domain5
-            Dim fold17 As String = "C:/Users/" + Form1.TextBox1.Text + "/AppData/Local/Google/Chrome/User Data/Default/Pepper Data/Shockwave Flash/WritableRoot/#SharedObjects/" + Me.ComboBox2.Text + "/" + domain4
-            Dim fold18 As String = "C:/Users/" + Form1.TextBox1.Text + "/AppData/Roaming/Macromedia/Flash Player/#SharedObjects/" + Me.ComboBox1.Text + "/" + domain4
+            Dim assetsKongChromeFolder As String = "C:/Users/" + Form1.TextBox1.Text + "/AppData/Local/Google/Chrome/User Data/Default/Pepper Data/Shockwave Flash/WritableRoot/#SharedObjects/" + Me.ComboBox2.Text + "/" + assetsDomain
+            Dim chatKongChromeFolder As String = "C:/Users/" + Form1.TextBox1.Text + "/AppData/Local/Google/Chrome/User Data/Default/Pepper Data/Shockwave Flash/WritableRoot/#SharedObjects/" + Me.ComboBox2.Text + "/" + chatDomain
+            Dim assetsKongNonChromeFolder As String = "C:/Users/" + Form1.TextBox1.Text + "/AppData/Roaming/Macromedia/Flash Player/#SharedObjects/" + Me.ComboBox1.Text + "/" + assetsDomain
+            Dim chatKongNonChromeFolder As String = "C:/Users/" + Form1.TextBox1.Text + "/AppData/Roaming/Macromedia/Flash Player/#SharedObjects/" + Me.ComboBox1.Text + "/" + chatDomain
+            Dim newgroundsChromeFolder As String = "C:/Users/" + Form1.TextBox1.Text + "/AppData/Local/Google/Chrome/User Data/Default/Pepper Data/Shockwave Flash/WritableRoot/#SharedObjects/" + Me.ComboBox2.Text + "/uploads.ungrounded.net"
+            Dim newgroundsNonChromeFolder As String = "C:/Users/" + Form1.TextBox1.Text + "/AppData/Roaming/Macromedia/Flash Player/#SharedObjects/" + Me.ComboBox1.Text + "/uploads.ungrounded.net"
+            Dim armorgamesChromeFolder As String = "C:/Users/" + Form1.TextBox1.Text + "/AppData/Local/Google/Chrome/User Data/Default/Pepper Data/Shockwave Flash/WritableRoot/#SharedObjects/" + Me.ComboBox2.Text + "/cache.armorgames.com"
+            Dim armorgamesNonChromeFolder As String = "C:/Users/" + Form1.TextBox1.Text + "/AppData/Roaming/Macromedia/Flash Player/#SharedObjects/" + Me.ComboBox1.Text + "/cache.armorgames.com"
+            Dim kongExternalChromeFolder As String = "C:/Users/" + Form1.TextBox1.Text + "/AppData/Local/Google/Chrome/User Data/Default/Pepper Data/Shockwave Flash/WritableRoot/#SharedObjects/" + Me.ComboBox2.Text + "/" + externalDomain
+            Dim kongExternalNonChromeFolder As String = "C:/Users/" + Form1.TextBox1.Text + "/AppData/Roaming/Macromedia/Flash Player/#SharedObjects/" + Me.ComboBox1.Text + "/" + externalDomain
+            Dim kongInternalChromeFolder As String = "C:/Users/" + Form1.TextBox1.Text + "/AppData/Local/Google/Chrome/User Data/Default/Pepper Data/Shockwave Flash/WritableRoot/#SharedObjects/" + Me.ComboBox2.Text + "/" + internalDomain
+            Dim kongInternalNonChromeFolder As String = "C:/Users/" + Form1.TextBox1.Text + "/AppData/Roaming/Macromedia/Flash Player/#SharedObjects/" + Me.ComboBox1.Text + "/" + internalDomain
 
-            Dim fold11 As String = "C:/Users/" + Form1.TextBox1.Text + "/AppData/Local/Google/Chrome/User Data/Default/Pepper Data/Shockwave Flash/WritableRoot/#SharedObjects/" + Me.ComboBox2.Text + "/" + domain6
-            Dim fold12 As String = "C:/Users/" + Form1.TextBox1.Text + "/AppData/Roaming/Macromedia/Flash Player/#SharedObjects/" + Me.ComboBox1.Text + "/" + domain6
+            Dim cdn3KongChromeFolder As String = "C:/Users/" + Form1.TextBox1.Text + "/AppData/Local/Google/Chrome/User Data/Default/Pepper Data/Shockwave Flash/WritableRoot/#SharedObjects/" + Me.ComboBox2.Text + "/" + cdn3Domain
+            Dim cdn3KongNonChromeFolder As String = "C:/Users/" + Form1.TextBox1.Text + "/AppData/Roaming/Macromedia/Flash Player/#SharedObjects/" + Me.ComboBox1.Text + "/" + cdn3Domain
 
             Dim currentDirectory As String = My.Application.Info.DirectoryPath
 
-            If Directory.Exists(fold9) Then
+            If Directory.Exists(assetsKongChromeFolder) Then
                 ' Each site folder is copied only if it exists, so sites never visited are simply
                 ' left out. Overwrite is True, so files left in SaveGames are replaced rather than
                 ' raising an error.
-                My.Computer.FileSystem.CopyDirectory(fold9, currentDirectory + "/SaveGames/assetsKongChrome", True)
+                My.Computer.FileSystem.CopyDirectory(assetsKongChromeFolder, currentDirectory + "/SaveGames/assetsKongChrome", True)
             End If
-            If Directory.Exists(fold2) Then
-                My.Computer.FileSystem.CopyDirectory(fold2, currentDirectory + "/SaveGames/chatKongChrome", True)
+            If Directory.Exists(chatKongChromeFolder) Then
+                My.Computer.FileSystem.CopyDirectory(chatKongChromeFolder, currentDirectory + "/SaveGames/chatKongChrome", True)
             End If
-            If Directory.Exists(fold5) Then
-                My.Computer.FileSystem.CopyDirectory(fold5, currentDirectory + "/SaveGames/assetsKongNonChrome", True)
+            If Directory.Exists(assetsKongNonChromeFolder) Then
+                My.Computer.FileSystem.CopyDirectory(assetsKongNonChromeFolder, currentDirectory + "/SaveGames/assetsKongNonChrome", True)
             End If
-            If Directory.Exists(fold6) Then
-                My.Computer.FileSystem.CopyDirectory(fold6, currentDirectory + "/SaveGames/chatKongNonChrome", True)
+            If Directory.Exists(chatKongNonChromeFolder) Then
+                My.Computer.FileSystem.CopyDirectory(chatKongNonChromeFolder, currentDirectory + "/SaveGames/chatKongNonChrome", True)
             End If
-            If Directory.Exists(fold7) Then
-                My.Computer.FileSystem.CopyDirectory(fold7, currentDirectory + "/SaveGames/newgroundsChrome", True)
+            If Directory.Exists(newgroundsChromeFolder) Then
+                My.Computer.FileSystem.CopyDirectory(newgroundsChromeFolder, currentDirectory + "/SaveGames/newgroundsChrome", True)
             End If
-            If Directory.Exists(fold8) Then
-                My.Computer.FileSystem.CopyDirectory(fold8, currentDirectory + "/SaveGames/newgroundsNonChrome", True)
+            If Directory.Exists(newgroundsNonChromeFolder) Then
+                My.Computer.FileSystem.CopyDirectory(newgroundsNonChromeFolder, currentDirectory + "/SaveGames/newgroundsNonChrome", True)
             End If
-            If Directory.Exists(fold) Then
-                My.Computer.FileSystem.CopyDirectory(fold, currentDirectory + "/SaveGames/armorgamesChrome", True)
+            If Directory.Exists(armorgamesChromeFolder) Then
+                My.Computer.FileSystem.CopyDirectory(armorgamesChromeFolder, currentDirectory + "/SaveGames/armorgamesChrome", True)
             End If
-            If Directory.Exists(fold4) Then
-                My.Computer.FileSystem.CopyDirectory(fold4, currentDirectory + "/SaveGames/armorgamesNonChrome", True)
+            If Directory.Exists(armorgamesNonChromeFolder) Then
+                My.Computer.FileSystem.CopyDirectory(armorgamesNonChromeFolder, currentDirectory + "/SaveGames/armorgamesNonChrome", True)
             End If
-            If Directory.Exists(fold16) Then
-                My.Computer.FileSystem.CopyDirectory(fold16, currentDirectory + "/SaveGames/KongExternalNonChrome", True)
+            If Directory.Exists(kongExternalNonChromeFolder) Then
+                My.Computer.FileSystem.CopyDirectory(kongExternalNonChromeFolder, currentDirectory + "/SaveGames/KongExternalNonChrome", True)
             End If
-            If Directory.Exists(fold10) Then
-                My.Computer.FileSystem.CopyDirectory(fold10, currentDirectory + "/SaveGames/KongExternalChrome", True)
+            If Directory.Exists(kongExternalChromeFolder) Then
+                My.Computer.FileSystem.CopyDirectory(kongExternalChromeFolder, currentDirectory + "/SaveGames/KongExternalChrome", True)
             End If
-            If Directory.Exists(fold17) Then
-                My.Computer.FileSystem.CopyDirectory(fold17, currentDirectory + "/SaveGames/InteralKongChrome", True)
+            If Directory.Exists(kongInternalChromeFolder) Then
+                My.Computer.FileSystem.CopyDirectory(kongInternalChromeFolder, currentDirectory + "/SaveGames/InteralKongChrome", True)
             End If
-            If Directory.Exists(fold18) Then
-                My.Computer.FileSystem.CopyDirectory(fold18, currentDirectory + "/SaveGames/InternalNonChrome", True)
+            If Directory.Exists(kongInternalNonChromeFolder) Then
+                My.Computer.FileSystem.CopyDirectory(kongInternalNonChromeFolder, currentDirectory + "/SaveGames/InternalNonChrome", True)
             End If
-            If Directory.Exists(fold11) Then
-                My.Computer.FileSystem.CopyDirectory(fold11, currentDirectory + "/SaveGames/cdn3KongChrome", True)
+            If Directory.Exists(cdn3KongChromeFolder) Then
+                My.Computer.FileSystem.CopyDirectory(cdn3KongChromeFolder, currentDirectory + "/SaveGames/cdn3KongChrome", True)
             End If
-            If Directory.Exists(fold12) Then
-                My.Computer.FileSystem.CopyDirectory(fold12, currentDirectory + "/SaveGames/cdn3KongNonChrome", True)
+            If Directory.Exists(cdn3KongNonChromeFolder) Then
+                My.Computer.FileSystem.CopyDirectory(cdn3KongNonChromeFolder, currentDirectory + "/SaveGames/cdn3KongNonChrome", True)
             End If
 
             ' An existing archive is moved beside the program so that 7za's "u" command updates it
