@@ -1,5 +1,4 @@
 Imports System.IO
-Imports System.IO.Directory
 
 Public Class Form2
 
